@@ -59,7 +59,7 @@ Public Class FormWeWy
         Try
             KatalogPlikow = OdczytParam("Konfiguracja", "Katalog Plików", "") & "\"
             BazaDanych = OdczytParam("Konfiguracja", "Baza danych", "")
-            If KatalogPlikow = "" Or BazaDanych = "" Then
+            If KatalogPlikow = "\" Or BazaDanych = "" Then
                 MessageBox.Show("Program do ubsługi kolektora danych CPT-8x00 nie jest skonfigurowany" & vbCrLf & "Uruchom program ""EtDruk Konfiguracja"" z Menu Start", "Uwaga", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                 BlokujBut()
                 Exit Sub
@@ -572,13 +572,13 @@ Public Class FormWeWy
                             ' The appended space makes a DBNull field concatenate to text. Txt
                             ' trims it away again.
                             If CzyJestKod = True Then Nazwa6 = Leader("Nazwa") & " "
-                            If CzyJestCenaD = True Then CenaD6 = Leader("CenaDet")
-                            If CzyJestCenaZ = True Then CenaZ6 = Leader("CenaZak")
-                            If CzyJestStan = True Then Stan6 = Leader("Stan")
+                            If CzyJestCenaD = True Then CenaD6 = If(IsDBNull(Leader("CenaDet")), Nothing, Leader("CenaDet"))
+                            If CzyJestCenaZ = True Then CenaZ6 = If(IsDBNull(Leader("CenaZak")), Nothing, Leader("CenaZak"))
+                            If CzyJestStan = True Then Stan6 = If(IsDBNull(Leader("Stan")), Nothing, Leader("Stan"))
                             If CzyJestVAT = True Then VAT6 = Leader("StawkaVAT") & " "
                             If CzyJestJM = True Then JM6 = Leader("Jednostka") & " "
                             If CzyJestIndeks = True Then KU6 = Leader("Indeks") & " "
-                            If CzyJestPrzelicznik = True Then Przelicznik6 = Leader("Przelicznik")
+                            If CzyJestPrzelicznik = True Then Przelicznik6 = If(IsDBNull(Leader("Przelicznik")), Nothing, Leader("Przelicznik"))
                             If CzyJestDataZm = True Then DataZm6 = Leader("DataZmiany") & " "
                             If CzyJestProducent = True Then Producent6 = Leader("Producent") & " "
                             If CzyJestJMPrzelicz = True Then JM2 = Leader("JednostkaPrzelicz") & " "

@@ -1,5 +1,3 @@
-Imports System.Reflection
-
 <Assembly: CollectionBehavior(DisableTestParallelization:=True)>
 
 ''' <summary>
@@ -29,7 +27,7 @@ Public Module Pomocnik
         Return Folder
     End Function
 
-    ''' <summary>Clears the programs' settings, the messages seen and the working folder.</summary>
+    ''' <summary>Clears the programs' settings and the messages seen, and sets the working folder.</summary>
     Public Sub Przygotuj(ParamArray Odpowiedz() As DialogResult)
         For Each Podklucz In {"\\Konfiguracja", "\\Ustawienia okien\\FormWeWy"}
             Using Klucz = Registry.CurrentUser.CreateSubKey(KluczApl & Podklucz)
@@ -82,6 +80,13 @@ Public Module Pomocnik
         Loop
     End Sub
 
+    Public Function Otworz(Of T As {Form, New})() As T
+        Dim Okno As New T
+        Okno.Show()
+        Application.DoEvents()
+        Return Okno
+    End Function
+
     Public Function Kontrolka(Of T As Control)(Okno As Control, Nazwa As String) As T
         Return CType(Okno.Controls.Find(Nazwa, True)(0), T)
     End Function
@@ -105,8 +110,7 @@ Public Module Pomocnik
     End Function
 
     Public Function Uruchom(Program As String, Argumenty As String) As Process
-        Dim Proces = Process.Start(New ProcessStartInfo(Program, Argumenty) With {.UseShellExecute = False, .WorkingDirectory = Katalog})
-        Return Proces
+        Return Process.Start(New ProcessStartInfo(Program, Argumenty) With {.UseShellExecute = False, .WorkingDirectory = Katalog})
     End Function
 
     ''' <summary>Runs SQL in the sample database; values go as ? parameters.</summary>

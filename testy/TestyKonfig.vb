@@ -1,13 +1,4 @@
-Imports EtDruk_Konfig
-
 Public Class TestyKonfig
-    Private Shared Function Otworz() As FormKonfig
-        Dim Okno As New FormKonfig
-        Okno.Show()
-        Application.DoEvents()
-        Return Okno
-    End Function
-
     Private Shared Function Pole(Okno As Form, Nazwa As String) As Control
         Return Kontrolka(Of Control)(Okno, Nazwa)
     End Function
@@ -44,7 +35,7 @@ Public Class TestyKonfig
     <Fact>
     Public Sub Zapisz_ZapisujeUstawieniaIPokazujeJePonownie()
         Przygotuj()
-        Using Okno = Otworz()
+        Using Okno = Otworz(Of FormKonfig)()
             Pole(Okno, "TextKatalogDlaPlikow").Text = Katalog
             UstawBaze(Okno, ZapytanieSQL)
             Pole(Okno, "TextProgramMag").Text = "Magazyn testowy"
@@ -67,10 +58,10 @@ Public Class TestyKonfig
         Assert.Equal(ZapytanieSQL.Split({vbCrLf}, StringSplitOptions.None), Odczyt("Zapytanie SQL"))
         For Each Nazwa In {"Hasło", "Pass"}
             Assert.DoesNotContain(Haslo, CStr(Odczyt(Nazwa)))
-            Assert.Equal(Haslo, New Szyfrowanie().Decrypt(Odczyt(Nazwa)))
+            Assert.Equal(Haslo, New EtDruk_Konfig.Szyfrowanie().Decrypt(Odczyt(Nazwa)))
         Next
 
-        Using Okno = Otworz()
+        Using Okno = Otworz(Of FormKonfig)()
             Assert.Equal(Katalog, Pole(Okno, "TextKatalogDlaPlikow").Text)
             Assert.Equal(Polaczenie, Pole(Okno, "ComboName").Text)
             Assert.Equal(Haslo, Pole(Okno, "TextPass").Text)
@@ -88,7 +79,7 @@ Public Class TestyKonfig
     Public Sub Anuluj_ZamykaBezZapisu()
         Przygotuj()
         Ustaw("Katalog Plików", "stary")
-        Using Okno = Otworz()
+        Using Okno = Otworz(Of FormKonfig)()
             Pole(Okno, "TextKatalogDlaPlikow").Text = "nowy"
             Klik(Okno, "ButAnuluj")
             Assert.True(Okno.IsDisposed)
@@ -101,7 +92,7 @@ Public Class TestyKonfig
     Public Sub KomputerTransmisyjny_BlokujeGrupyIJestZapisywany()
         Przygotuj()
         Dim Grupy = {"GroupDB", "GroupCom", "GroupOpcje", "GroupSQL", "ButTest", "ButTestCom"}
-        Using Okno = Otworz()
+        Using Okno = Otworz(Of FormKonfig)()
             Dim Transmisyjny = Kontrolka(Of CheckBox)(Okno, "CheckKompTransmis")
             Transmisyjny.Checked = False
             Assert.All(Grupy, Sub(Nazwa) Assert.False(Pole(Okno, Nazwa).Enabled, Nazwa))
@@ -111,7 +102,7 @@ Public Class TestyKonfig
             Klik(Okno, "ButZapisz")
         End Using
         Assert.Equal("Nie", Odczyt("Transmisyjny"))
-        Using Okno = Otworz()
+        Using Okno = Otworz(Of FormKonfig)()
             Assert.False(Kontrolka(Of CheckBox)(Okno, "CheckKompTransmis").Checked)
             Assert.All(Grupy, Sub(Nazwa) Assert.False(Pole(Okno, Nazwa).Enabled, Nazwa))
         End Using
@@ -121,7 +112,7 @@ Public Class TestyKonfig
     Public Sub TypPolaczenia_ListyIPolaAutoryzacji()
         Przygotuj()
         ZarejestrujDsn()
-        Using Okno = Otworz()
+        Using Okno = Otworz(Of FormKonfig)()
             Dim Lista = Kontrolka(Of ComboBox)(Okno, "ComboName")
             Zaznacz(Okno, "RadioODBCsys")
             Assert.Contains("dsnsystemowe", Lista.Items.Cast(Of String))
@@ -144,7 +135,7 @@ Public Class TestyKonfig
     <Fact>
     Public Sub TestBazy_PokazujeWynikZapytania()
         Przygotuj()
-        Using Okno = Otworz()
+        Using Okno = Otworz(Of FormKonfig)()
             UstawBaze(Okno, ZapytanieSQL)
             Klik(Okno, "ButTest")
             Using Wynik = OknoWyniku()
@@ -162,7 +153,7 @@ Public Class TestyKonfig
     <Fact>
     Public Sub TestBazy_BrakujacePolaLimit200IBledy()
         Przygotuj()
-        Using Okno = Otworz()
+        Using Okno = Otworz(Of FormKonfig)()
             UstawBaze(Okno, "SELECT g AS ""Kod"", 'Towar ' || g AS ""Nazwa"", 1.5 AS ""CenaDet"" FROM generate_series(1, 250) g")
             Klik(Okno, "ButTest")
             Using Wynik = OknoWyniku()
@@ -196,7 +187,7 @@ Public Class TestyKonfig
     Public Sub DajPolaczenie_RodzajeAutoryzacji()
         Przygotuj()
         ZarejestrujDsn()
-        Using Okno = Otworz()
+        Using Okno = Otworz(Of FormKonfig)()
             Pole(Okno, "TextSQL").Text = ZapytanieSQL
             Zaznacz(Okno, "RadioODBCuser", "RadioDsn")
             Pole(Okno, "ComboName").Text = "dsnuzytkownika"
@@ -226,7 +217,7 @@ Public Class TestyKonfig
     Public Sub Haslo_UszkodzoneWczytujeSiePuste()
         Przygotuj()
         Ustaw("Pass", "to nie jest szyfr", "User", "magazynier")
-        Using Okno = Otworz()
+        Using Okno = Otworz(Of FormKonfig)()
             Assert.Equal("", Pole(Okno, "TextPass").Text)
             Assert.Equal("magazynier", Pole(Okno, "TextUser").Text)
             Assert.Empty(Komunikaty)
@@ -236,7 +227,7 @@ Public Class TestyKonfig
     <Fact>
     Public Sub TestKolektora_PokazujeStatusAlboBlad()
         Przygotuj()
-        Using Okno = Otworz()
+        Using Okno = Otworz(Of FormKonfig)()
             Using K As New Kolektor("{}")
                 Klik(Okno, "ButTestCom")
             End Using
@@ -252,7 +243,7 @@ Public Class TestyKonfig
     Public Sub Zapisz_OstrzegaPrzedPrzepelnieniemKolektora()
         Przygotuj(DialogResult.No)
         Ustaw("Katalog Plików", "stary")
-        Using Okno = Otworz()
+        Using Okno = Otworz(Of FormKonfig)()
             Pole(Okno, "TextKatalogDlaPlikow").Text = "nowy"
             UstawBaze(Okno, "SELECT g AS ""Kod"" FROM generate_series(1, 90000) g")
             Klik(Okno, "ButZapisz")

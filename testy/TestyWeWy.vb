@@ -1,5 +1,3 @@
-Imports EtDruk_Wyślij_Odbierz
-
 Public Class TestyWeWy
     Private Shared ReadOnly Pliki As String = Path.Combine(Katalog, "pliki")
     Private Shared ReadOnly Nowe As String = Path.Combine(Pliki, "nowe")
@@ -20,13 +18,6 @@ Public Class TestyWeWy
         Ustaw(Pary)
     End Sub
 
-    Private Shared Function Otworz() As FormWeWy
-        Dim Okno As New FormWeWy
-        Okno.Show()
-        Application.DoEvents()
-        Return Okno
-    End Function
-
     Private Shared Function Etykieta(Okno As Form, Nazwa As String) As String
         Return Kontrolka(Of Label)(Okno, Nazwa).Text
     End Function
@@ -39,25 +30,25 @@ Public Class TestyWeWy
     Public Sub Start_BlokujePrzyciskiBezKonfiguracjiIPamietaPolozenie()
         Dim Przyciski = {"ButStatus", "ButOdbierz", "ButSynchronizuj", "PanelWew"}
         Przygotuj()
-        Using Okno = Otworz()
+        Using Okno = Otworz(Of FormWeWy)()
             Assert.Contains("nie jest skonfigurowany" & vbCrLf, Komunikaty.Single())
             Assert.All(Przyciski, Sub(Nazwa) Assert.False(Kontrolka(Of Control)(Okno, Nazwa).Enabled, Nazwa))
         End Using
         Konfiguruj("Transmisyjny", "Nie")
         Odpowiadaj()
-        Using Okno = Otworz()
+        Using Okno = Otworz(Of FormWeWy)()
             Assert.Equal("Ten komputer nie jest skonfigurowany jako transmisyjny do kolektora.", Komunikaty.Single())
             Assert.All(Przyciski, Sub(Nazwa) Assert.False(Kontrolka(Of Control)(Okno, Nazwa).Enabled, Nazwa))
         End Using
         Konfiguruj()
         Odpowiadaj()
-        Using Okno = Otworz()
+        Using Okno = Otworz(Of FormWeWy)()
             Assert.All(Przyciski, Sub(Nazwa) Assert.True(Kontrolka(Of Control)(Okno, Nazwa).Enabled, Nazwa))
             Okno.Left = 123
             Okno.Top = 77
             Okno.Close()
         End Using
-        Using Okno = Otworz()
+        Using Okno = Otworz(Of FormWeWy)()
             Assert.Equal(123, Okno.Left)
             Assert.Equal(77, Okno.Top)
         End Using
@@ -69,7 +60,7 @@ Public Class TestyWeWy
         Przygotuj(DialogResult.Yes)
         Konfiguruj()
         Using K As New Kolektor("{""transakcje"": [""DOK|PZ|1|2026-12-01"", ""POZ|5901234123457|2""], ""data_bazy"": ""2026-12-10 12:00:00"", ""przesuniecie_zegara"": 3600}"),
-              Okno = Otworz()
+              Okno = Otworz(Of FormWeWy)()
             Klik(Okno, "ButStatus")
             Assert.Equal("CPT8400-0001", Etykieta(Okno, "LblNumerSeryjny"))
             Assert.Equal("EtDruk ver.3", Etykieta(Okno, "LblWersjaProgramu"))
@@ -77,7 +68,7 @@ Public Class TestyWeWy
             Assert.Equal("2", Etykieta(Okno, "LblIleTransakcji"))
             Assert.Equal(CStr(16000000 - 38), Etykieta(Okno, "LblWolnaPamiec"))
             Assert.Equal("2026-12-10 12:00:00", Etykieta(Okno, "LblDataBazyDanychKolekt"))
-            Assert.StartsWith(Now.AddHours(1).ToString("yyyy-MM-dd HH"), Etykieta(Okno, "LblDataSystKolektora"))
+            Assert.InRange(Date.Parse(Etykieta(Okno, "LblDataSystKolektora")), Now.AddMinutes(59), Now.AddHours(1))
             Assert.StartsWith("Czas systemowy kolektora różni się od czasu w komputerze.", Komunikaty.Single())
             Assert.InRange(CInt(K.Stan()("przesuniecie_zegara")), -5, 5)
         End Using
@@ -89,7 +80,7 @@ Public Class TestyWeWy
         Konfiguruj()
         Dim BledneKody = Path.Combine(Application.LocalUserAppDataPath, "Błędne_kody.txt")
         File.Delete(BledneKody)
-        Using K As New Kolektor("{}", "--program ""EtDruk ver.3 PJ"""), Okno = Otworz()
+        Using K As New Kolektor("{}", "--program ""EtDruk ver.3 PJ"""), Okno = Otworz(Of FormWeWy)()
             Klik(Okno, "ButWyslijWszystko")
             Dim Stan = K.Stan()
             Assert.Equal({Mleko, Ser, Chleb}, CType(Stan("towary"), Dictionary(Of String, Object)).Keys)
@@ -119,7 +110,7 @@ Public Class TestyWeWy
         Przygotuj()
         Baza("DROP TABLE IF EXISTS zmiany; CREATE TABLE zmiany AS SELECT * FROM kartoteka")
         Konfiguruj("Zapytanie SQL", ZapytanieSQL.Replace("kartoteka", "zmiany"))
-        Using K As New Kolektor("{}"), Okno = Otworz()
+        Using K As New Kolektor("{}"), Okno = Otworz(Of FormWeWy)()
             Kontrolka(Of RadioButton)(Okno, Metoda).Checked = True
             Klik(Okno, "ButWyslijWszystko")
             Baza("UPDATE zmiany SET ilosc = ? WHERE ean = ?", 99, Mleko)
@@ -143,7 +134,7 @@ Public Class TestyWeWy
         Konfiguruj("Kasuj bez pytania", "Nie")
         Directory.CreateDirectory(Nowe)
         File.WriteAllText(Path.Combine(Nowe, "PZ 7-2026 2026-12-01.txt"), "wcześniejszy")
-        Using K As New Kolektor(Dokumenty), Okno = Otworz()
+        Using K As New Kolektor(Dokumenty), Okno = Otworz(Of FormWeWy)()
             Klik(Okno, "ButOdbierz")
             Assert.Equal("5901234123457,2" & vbCrLf & "5907777000015,1.5" & vbCrLf, File.ReadAllText(Path.Combine(Nowe, "PZ 7-2026 2026-12-01 - kopia 1.txt")))
             Assert.Equal("5900000000017,4" & vbCrLf, File.ReadAllText(Path.Combine(Nowe, "Inw. 3 2026-12-02.txt")))
@@ -162,14 +153,14 @@ Public Class TestyWeWy
     Public Sub Odbierz_BledneLinieIBrakDokumentow()
         Przygotuj()
         Konfiguruj()
-        Using K As New Kolektor("{""transakcje"": [""DOK|PZ|1|2026-12-01"", ""POZ|5901234123457|2" & "\r" & "5:POZ|5900000000017|1""]}"), Okno = Otworz()
+        Using K As New Kolektor("{""transakcje"": [""DOK|PZ|1|2026-12-01"", ""POZ|5901234123457|2" & "\r" & "5:POZ|5900000000017|1""]}"), Okno = Otworz(Of FormWeWy)()
             Klik(Okno, "ButOdbierz")
             Assert.Equal("W odczytanych danych występują błędy. Proszę ponowić odczyt.", Komunikaty.Single())
             Assert.Empty(Directory.GetFiles(Nowe))
             Assert.Equal(2, K.Stan()("transakcje").Length)
         End Using
         Odpowiadaj()
-        Using K As New Kolektor("{}"), Okno = Otworz()
+        Using K As New Kolektor("{}"), Okno = Otworz(Of FormWeWy)()
             Klik(Okno, "ButOdbierz")
             Assert.Equal("Brak dokumentów do odczytu w pamięci kolektora.", Komunikaty.Single())
         End Using
@@ -179,7 +170,7 @@ Public Class TestyWeWy
     Public Sub Synchronizuj_OdbieraIWysylaZmiany()
         Przygotuj()
         Konfiguruj()
-        Using K As New Kolektor(Dokumenty), Okno = Otworz()
+        Using K As New Kolektor(Dokumenty), Okno = Otworz(Of FormWeWy)()
             Klik(Okno, "ButSynchronizuj")
             Assert.Equal(2, Directory.GetFiles(Nowe).Length)
             Assert.Empty(K.Stan()("transakcje"))
@@ -194,7 +185,7 @@ Public Class TestyWeWy
         Przygotuj(DialogResult.No, DialogResult.No, DialogResult.Yes, DialogResult.OK, DialogResult.Yes)
         Konfiguruj()
         Dim Pamiec = Dokumenty.Replace("}", ", ""towary"": {""" & Mleko & """: """ & Mleko & New String("x"c, 156) & """}, ""data_bazy"": ""2026-12-10 12:00:00""}")
-        Using K As New Kolektor(Pamiec), Okno = Otworz()
+        Using K As New Kolektor(Pamiec), Okno = Otworz(Of FormWeWy)()
             Klik(Okno, "ButKasujBaze")
             Klik(Okno, "ButKasujDokumenty")
             Assert.Single(Towary(K))
@@ -215,7 +206,7 @@ Public Class TestyWeWy
     Public Sub Wysun_PrzesuwaPanelITamIZPowrotem()
         Przygotuj()
         Konfiguruj()
-        Using Okno = Otworz()
+        Using Okno = Otworz(Of FormWeWy)()
             Dim Panel = Kontrolka(Of Panel)(Okno, "PanelWysuwany")
             Dim Przycisk = Kontrolka(Of Button)(Okno, "ButWysun")
             Dim Lewa = Panel.Left
@@ -232,7 +223,7 @@ Public Class TestyWeWy
     Public Sub Wyslij_PelnaPamiecIBrakBazyPrzerywaja()
         Przygotuj()
         Konfiguruj()
-        Using K As New Kolektor("{}", "--pamiec 400"), Okno = Otworz()
+        Using K As New Kolektor("{}", "--pamiec 400"), Okno = Otworz(Of FormWeWy)()
             Klik(Okno, "ButWyslijWszystko")
             Assert.StartsWith("Bład zapisu danych w pamięci kolektora", Komunikaty.Single())
             Assert.Equal(2, Towary(K).Count)
@@ -240,7 +231,7 @@ Public Class TestyWeWy
         End Using
         Konfiguruj("Hasło", New EtDruk_Konfig.Szyfrowanie().Encrypt("złe hasło"))
         Odpowiadaj()
-        Using K As New Kolektor("{}"), Okno = Otworz()
+        Using K As New Kolektor("{}"), Okno = Otworz(Of FormWeWy)()
             Klik(Okno, "ButWyslijWszystko")
             Assert.StartsWith("Błąd połączenia z bazą danych", Komunikaty.Single())
             Assert.Empty(Towary(K))
@@ -252,13 +243,13 @@ Public Class TestyWeWy
     Public Sub Status_KolektorMilczyLubMaInnyProgram()
         Przygotuj()
         Konfiguruj()
-        Using K As New Kolektor("{}"), Okno = Otworz()
+        Using K As New Kolektor("{}"), Okno = Otworz(Of FormWeWy)()
             Uruchom("kill", "-STOP " & K.Proces.Id).WaitForExit()
             Klik(Okno, "ButStatus")
             Assert.Equal("Brak komunikacji z kolektorem", Komunikaty.Single())
         End Using
         Odpowiadaj()
-        Using K As New Kolektor("{}", "--program ""Inny ver.1"""), Okno = Otworz()
+        Using K As New Kolektor("{}", "--program ""Inny ver.1"""), Okno = Otworz(Of FormWeWy)()
             Klik(Okno, "ButStatus")
             Assert.Equal("Nieobsługiwana wersja oprogramowania w kolektorze", Komunikaty.Single())
             Assert.Equal("Inny ver.1", Etykieta(Okno, "LblWersjaProgramu"))

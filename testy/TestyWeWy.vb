@@ -29,17 +29,19 @@ Public Class TestyWeWy
     <Fact>
     Public Sub Start_BlokujePrzyciskiBezKonfiguracjiIPamietaPolozenie()
         Dim Przyciski = {"ButStatus", "ButOdbierz", "ButSynchronizuj", "PanelWew"}
+        Dim Zablokowany = Sub(Komunikat As String)
+                              Odpowiadaj()
+                              Using Okno = Otworz(Of FormWeWy)()
+                                  Assert.Contains(Komunikat, Komunikaty.Single())
+                                  Assert.All(Przyciski, Sub(Nazwa) Assert.False(Kontrolka(Of Control)(Okno, Nazwa).Enabled, Nazwa))
+                              End Using
+                          End Sub
         Przygotuj()
-        Using Okno = Otworz(Of FormWeWy)()
-            Assert.Contains("nie jest skonfigurowany" & vbCrLf, Komunikaty.Single())
-            Assert.All(Przyciski, Sub(Nazwa) Assert.False(Kontrolka(Of Control)(Okno, Nazwa).Enabled, Nazwa))
-        End Using
+        Zablokowany("nie jest skonfigurowany" & vbCrLf)
+        Konfiguruj("Katalog Plików", "")
+        Zablokowany("nie jest skonfigurowany" & vbCrLf)
         Konfiguruj("Transmisyjny", "Nie")
-        Odpowiadaj()
-        Using Okno = Otworz(Of FormWeWy)()
-            Assert.Equal("Ten komputer nie jest skonfigurowany jako transmisyjny do kolektora.", Komunikaty.Single())
-            Assert.All(Przyciski, Sub(Nazwa) Assert.False(Kontrolka(Of Control)(Okno, Nazwa).Enabled, Nazwa))
-        End Using
+        Zablokowany("Ten komputer nie jest skonfigurowany jako transmisyjny do kolektora.")
         Konfiguruj()
         Odpowiadaj()
         Using Okno = Otworz(Of FormWeWy)()

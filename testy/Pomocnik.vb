@@ -109,6 +109,13 @@ Public Module Pomocnik
         End Using
     End Function
 
+    ''' <summary>Registers dsnuzytkownika and dsnsystemowe, both on the sample database.</summary>
+    Public Sub ZarejestrujDsn()
+        For Each Rodzaj In {"uzytkownika", "systemowe"}
+            Uruchom("python3", """" & Repo & "/stubs/dodaj_dsn.py"" dsn" & Rodzaj & " " & Rodzaj & " localhost 5432 magazyn magazynier " & Haslo).WaitForExit()
+        Next
+    End Sub
+
     Public Function Uruchom(Program As String, Argumenty As String) As Process
         Return Process.Start(New ProcessStartInfo(Program, Argumenty) With {.UseShellExecute = False, .WorkingDirectory = Katalog})
     End Function

@@ -17,12 +17,6 @@ Public Class TestyKonfig
         Pole(Okno, "TextSQL").Text = SQL
     End Sub
 
-    Private Shared Sub ZarejestrujDsn()
-        For Each Rodzaj In {"uzytkownika", "systemowe"}
-            Uruchom("python3", """" & Repo & "/stubs/dodaj_dsn.py"" dsn" & Rodzaj & " " & Rodzaj & " localhost 5432 magazyn magazynier " & Haslo).WaitForExit()
-        Next
-    End Sub
-
     Private Shared Function OknoWyniku() As FormWynikSQL
         Czekaj(Function() Application.OpenForms.OfType(Of FormWynikSQL).Any())
         Return Application.OpenForms.OfType(Of FormWynikSQL).First()
@@ -207,9 +201,13 @@ Public Class TestyKonfig
             Zaznacz(Okno, "RadioODBCsys", "RadioTrust")
             Pole(Okno, "ComboName").Text = "dsnsystemowe"
             Klik(Okno, "ButTest")
-            Assert.Equal(2, Komunikaty.Count)
+            Zaznacz(Okno, "RadioODBCuser", "RadioTrust")
+            Pole(Okno, "ComboName").Text = "dsnuzytkownika"
+            Klik(Okno, "ButTest")
+            Assert.Equal(3, Komunikaty.Count)
             Assert.Contains("password authentication failed", Komunikaty(0))
             Assert.Contains("Połączenie zaufane tylko dla Microsoft SQL Server", Komunikaty(1))
+            Assert.Contains("Połączenie zaufane tylko dla Microsoft SQL Server", Komunikaty(2))
         End Using
     End Sub
 

@@ -239,6 +239,13 @@ Public Class TestyWeWy
             Assert.Empty(Towary(K))
             Assert.True(Kontrolka(Of Button)(Okno, "ButStatus").Enabled)
         End Using
+        ZarejestrujDsn()
+        Konfiguruj("Typ połączenia", "ODBC użytkownika", "Baza danych", "dsnuzytkownika", "Autoryzacja", "Połączenie zaufane")
+        Odpowiadaj()
+        Using Okno = Otworz(Of FormWeWy)()
+            Klik(Okno, "ButWyslijWszystko")
+            Assert.Contains("Połączenie zaufane tylko dla Microsoft SQL Server", Komunikaty.Single())
+        End Using
     End Sub
 
     <Fact>

@@ -17,7 +17,7 @@ Public Class FormKonfig
     Private DlugWysylacUrz As Integer = 1
     Private DlugDataZmiany As Integer = 19
     Private DlugProducent As Integer = 25
-    Private DlugRekorduDB As Integer = 17 + DlugKod + DlugNazwa + DlugCenaDet + DlugCenaZak + DlugStan + DlugVAT + DlugJM + DlugCKU + DlugPrzelicznik + DlugWysylacUrz + DlugDataZmiany
+    Private DlugRekorduDB As Integer = 17 + DlugKod + DlugNazwa + DlugCenaDet + DlugCenaZak + DlugStan + DlugVAT + DlugJM + DlugCKU + DlugPrzelicznik + DlugWysylacUrz + DlugDataZmiany + DlugProducent
 
     Private Sub FormKonfig_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         Try
@@ -251,9 +251,9 @@ Public Class FormKonfig
         TestTow = 0
         LblProszeCzekac.Visible = True
         Application.DoEvents()
+        Dim ConnEANSKAN As Odbc.OdbcConnection = Nothing
         Try
             Dim SQLCzytajTow As Odbc.OdbcCommand
-            Dim ConnEANSKAN As Odbc.OdbcConnection
             Dim Reader As Odbc.OdbcDataReader
             Dim SQLBrakOpcjonalne, SQLBrak As String
             Dim OknoWynikSQL As FormWynikSQL
@@ -426,6 +426,8 @@ Public Class FormKonfig
             Reader.Close()
             ConnEANSKAN.Close()
         Catch ex As Exception
+            LblProszeCzekac.Visible = False
+            If ConnEANSKAN IsNot Nothing Then ConnEANSKAN.Close()
             If BezBleduItabeli = False Then
                 Throw ex
             End If
@@ -513,7 +515,7 @@ Public Class FormKonfig
                     Do While SerialPortCom.BytesToRead > 0
                         STR &= SerialPortCom.ReadExisting
                     Loop
-                    If STR.IndexOf("OK-STATUS") > 0 Then
+                    If STR.IndexOf("OK-STATUS") >= 0 Then
                         ZakonczOK = True
                         Exit Do
                     Else
@@ -629,7 +631,11 @@ RadioODBCsys.CheckedChanged, RadioConnectionString.CheckedChanged
                     Baza = ""
                     Serwer = ""
                     Dim Klucz As RegistryKey
-                    Klucz = Registry.LocalMachine.OpenSubKey("SOFTWARE\\ODBC\\ODBC.INI\\" & ComboName.Text, False)
+                    If RadioODBCuser.Checked Then
+                        Klucz = Registry.CurrentUser.OpenSubKey("SOFTWARE\\ODBC\\ODBC.INI\\" & ComboName.Text, False)
+                    Else
+                        Klucz = Registry.LocalMachine.OpenSubKey("SOFTWARE\\ODBC\\ODBC.INI\\" & ComboName.Text, False)
+                    End If
                     If Klucz Is Nothing Then
                         Throw New Exception("Brak podanego ODBC")
                     End If

@@ -336,8 +336,12 @@ Public Class FormWeWy
                 NazwaDB = ""
                 NazwaSerwer = ""
                 ' For the trusted mode, server and database are read from the DSN's entry under
-                ' the machine key.
-                WejscieDoRejestru = Registry.LocalMachine.OpenSubKey("SOFTWARE\\ODBC\\ODBC.INI\\" & BazaDanych, False)
+                ' the user key for a user DSN, else under the machine key.
+                If OdczytParam("Konfiguracja", "Typ połączenia", "nic") = "ODBC użytkownika" Then
+                    WejscieDoRejestru = Registry.CurrentUser.OpenSubKey("SOFTWARE\\ODBC\\ODBC.INI\\" & BazaDanych, False)
+                Else
+                    WejscieDoRejestru = Registry.LocalMachine.OpenSubKey("SOFTWARE\\ODBC\\ODBC.INI\\" & BazaDanych, False)
+                End If
                 If WejscieDoRejestru Is Nothing Then Throw New Exception("Brak podanego ODBC")
                 NazwaDB = WejscieDoRejestru.GetValue("Database")
                 NazwaSerwer = WejscieDoRejestru.GetValue("Server")
@@ -466,10 +470,12 @@ Public Class FormWeWy
                 Leader.Close()
 
                 If L = 0 Then
+                    Polaczenie.Close()
                     Pozamykaj()
                     MessageBox.Show("Brak towarów do wysłania.", "Uwaga", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                     Exit Sub
                 ElseIf Not CzyJestKod = True Or Not CzyJestNazwa = True Or Not CzyJestCenaD = True Then
+                    Polaczenie.Close()
                     Pozamykaj()
                     Dim Komunikat As String
                     Komunikat = "Brakuje w bazie danych obowiązkowego pola:"
@@ -490,6 +496,7 @@ Public Class FormWeWy
                 Application.DoEvents()
                 If SprawdzIlosc(L) = True Then
                     If MessageBox.Show("Wybrana konfiguracja może doprowadzić do przepełnienia pamięci kolektora." & vbCrLf & "Czy chcesz kontynuować", "Uwaga", MessageBoxButtons.YesNo, MessageBoxIcon.Information) = DialogResult.No Then
+                        Polaczenie.Close()
                         Pozamykaj()
                         Exit Sub
                     End If
@@ -753,6 +760,7 @@ Public Class FormWeWy
 
                 Else
                     MessageBox.Show("Brak danych do wysłania", "Informacja", MessageBoxButtons.OK, MessageBoxIcon.Information)
+                    Polaczenie.Close()
                     Pozamykaj()
                     Exit Sub
                 End If
@@ -819,6 +827,8 @@ Public Class FormWeWy
 
                     StatusKolektora() 'podświetlimy kolektor
 
+                    Odpowiedz4 = ""
+                    Proba4 = 0
                     Dim DoSerial9 As Byte() = System.Text.Encoding.Default.GetBytes("BACKLIGHT" & vbCr)
                     SerialPortCom.Write(DoSerial9, 0, DoSerial9.Length)
                     Do While Proba4 < 100
@@ -834,6 +844,8 @@ Public Class FormWeWy
                     Loop
 
                     Dim NowaMelodia As Boolean = False
+                    Odpowiedz4 = ""
+                    Proba4 = 0
                     Dim DoSerial10 As Byte() = System.Text.Encoding.Default.GetBytes("BEEP:201052088405" & vbCr)
                     SerialPortCom.Write(DoSerial10, 0, DoSerial10.Length)
                     Do While Proba4 < 100
@@ -855,6 +867,8 @@ Public Class FormWeWy
                     ' When the collector rejects the parameterised beep with ERR-UNKNOWN or does
                     ' not confirm it, the plain BEEP is sent instead.
                     If NowaMelodia = False Then
+                        Odpowiedz4 = ""
+                        Proba4 = 0
                         Dim DoSerial11 As Byte() = System.Text.Encoding.Default.GetBytes("BEEP" & vbCr)
                         SerialPortCom.Write(DoSerial11, 0, DoSerial11.Length)
                         Do While Proba4 < 100
@@ -884,6 +898,7 @@ Public Class FormWeWy
 
         End If
 
+        Polaczenie.Close()
         Pozamykaj()
 
     End Sub
@@ -1423,7 +1438,7 @@ Public Class FormWeWy
                 ' A difference of more than 2 minutes either way triggers the prompt, and an
                 ' unparsed collector time always does. SYS-DATE and SYS-TIME are sent with 1 s
                 ' pauses and their replies are not read.
-                If DataKolekt.AddMinutes(2) < Now Or DataKolekt.AddMinutes(-2) > Now Then
+                If DataKolekt.AddMinutes(2) < Now OrElse DataKolekt.AddMinutes(-2) > Now Then
                     If MessageBox.Show("Czas systemowy kolektora różni się od czasu w komputerze." & vbCrLf & "Czy zaktualizować czas w kolektorze?", "Uwaga", MessageBoxButtons.YesNo, MessageBoxIcon.Information) = DialogResult.Yes Then
                         Dim DoSerial6 As Byte() = System.Text.Encoding.Default.GetBytes("SYS-DATE:" & Now.ToString("yyyy-MM-dd") & vbCr)
                         SerialPortCom.Write(DoSerial6, 0, DoSerial6.Length)

@@ -408,7 +408,7 @@ Public Class FormWeWy
         If StatusKolektora() = True Then
 
             Dim Command As OdbcCommand
-            Dim Leader As OdbcDataReader
+            Dim Reader As OdbcDataReader
 
             Dim L As Integer
 
@@ -445,29 +445,29 @@ Public Class FormWeWy
                 Command.CommandText = SQL
                 ' The first pass only counts rows and checks column names on the first row. The
                 ' same query runs again below for the actual send.
-                Leader = Command.ExecuteReader()
+                Reader = Command.ExecuteReader()
                 L = 0
-                If Leader.HasRows Then
+                If Reader.HasRows Then
                     L = 0
-                    While Leader.Read
+                    While Reader.Read
                         If L = 0 Then
-                            If JestPole("Kod", Leader) Then CzyJestKod = True
-                            If JestPole("Nazwa", Leader) Then CzyJestNazwa = True
-                            If JestPole("CenaDet", Leader) Then CzyJestCenaD = True
-                            If JestPole("CenaZak", Leader) Then CzyJestCenaZ = True
-                            If JestPole("Stan", Leader) Then CzyJestStan = True
-                            If JestPole("StawkaVAT", Leader) Then CzyJestVAT = True
-                            If JestPole("Jednostka", Leader) Then CzyJestJM = True
-                            If JestPole("Przelicznik", Leader) Then CzyJestPrzelicznik = True
-                            If JestPole("JednostkaPrzelicz", Leader) Then CzyJestJMPrzelicz = True
-                            If JestPole("DataZmiany", Leader) Then CzyJestDataZm = True
-                            If JestPole("Producent", Leader) Then CzyJestProducent = True
-                            If JestPole("Indeks", Leader) Then CzyJestIndeks = True
+                            If JestPole("Kod", Reader) Then CzyJestKod = True
+                            If JestPole("Nazwa", Reader) Then CzyJestNazwa = True
+                            If JestPole("CenaDet", Reader) Then CzyJestCenaD = True
+                            If JestPole("CenaZak", Reader) Then CzyJestCenaZ = True
+                            If JestPole("Stan", Reader) Then CzyJestStan = True
+                            If JestPole("StawkaVAT", Reader) Then CzyJestVAT = True
+                            If JestPole("Jednostka", Reader) Then CzyJestJM = True
+                            If JestPole("Przelicznik", Reader) Then CzyJestPrzelicznik = True
+                            If JestPole("JednostkaPrzelicz", Reader) Then CzyJestJMPrzelicz = True
+                            If JestPole("DataZmiany", Reader) Then CzyJestDataZm = True
+                            If JestPole("Producent", Reader) Then CzyJestProducent = True
+                            If JestPole("Indeks", Reader) Then CzyJestIndeks = True
                         End If
                         L = L + 1
                     End While
                 End If
-                Leader.Close()
+                Reader.Close()
 
                 If L = 0 Then
                     Polaczenie.Close()
@@ -532,8 +532,8 @@ Public Class FormWeWy
                 Dim DodDoTr As Integer = 0
                 Dim DodDoBaz As Integer = 0
                 Dim AktDoBaz As Integer = 0
-                Leader = Command.ExecuteReader()
-                If Leader.HasRows Then
+                Reader = Command.ExecuteReader()
+                If Reader.HasRows Then
 
                     Dim I As Integer = 0
                     Dim PrzedWyslaniem As Integer = 0
@@ -570,25 +570,25 @@ Public Class FormWeWy
                     ' Przerwij is also set by FormClosing and by the error replies. DoEvents
                     ' inside the loop lets a close request stop the transfer after the current
                     ' row.
-                    Do While Leader.Read And Przerwij = False
+                    Do While Reader.Read And Przerwij = False
 
                         ' Rows with a null Kod are skipped and not counted, so the progress count
                         ' can stay below L.
-                        If Not Leader("Kod") Is System.DBNull.Value Then
-                            Kod6 = Leader("Kod")
+                        If Not Reader("Kod") Is System.DBNull.Value Then
+                            Kod6 = Reader("Kod")
                             ' The appended space makes a DBNull field concatenate to text. Txt
                             ' trims it away again.
-                            If CzyJestKod = True Then Nazwa6 = Leader("Nazwa") & " "
-                            If CzyJestCenaD = True Then CenaD6 = If(IsDBNull(Leader("CenaDet")), Nothing, Leader("CenaDet"))
-                            If CzyJestCenaZ = True Then CenaZ6 = If(IsDBNull(Leader("CenaZak")), Nothing, Leader("CenaZak"))
-                            If CzyJestStan = True Then Stan6 = If(IsDBNull(Leader("Stan")), Nothing, Leader("Stan"))
-                            If CzyJestVAT = True Then VAT6 = Leader("StawkaVAT") & " "
-                            If CzyJestJM = True Then JM6 = Leader("Jednostka") & " "
-                            If CzyJestIndeks = True Then KU6 = Leader("Indeks") & " "
-                            If CzyJestPrzelicznik = True Then Przelicznik6 = If(IsDBNull(Leader("Przelicznik")), Nothing, Leader("Przelicznik"))
-                            If CzyJestDataZm = True Then DataZm6 = Leader("DataZmiany") & " "
-                            If CzyJestProducent = True Then Producent6 = Leader("Producent") & " "
-                            If CzyJestJMPrzelicz = True Then JM2 = Leader("JednostkaPrzelicz") & " "
+                            If CzyJestKod = True Then Nazwa6 = Reader("Nazwa") & " "
+                            If CzyJestCenaD = True Then CenaD6 = If(IsDBNull(Reader("CenaDet")), Nothing, Reader("CenaDet"))
+                            If CzyJestCenaZ = True Then CenaZ6 = If(IsDBNull(Reader("CenaZak")), Nothing, Reader("CenaZak"))
+                            If CzyJestStan = True Then Stan6 = If(IsDBNull(Reader("Stan")), Nothing, Reader("Stan"))
+                            If CzyJestVAT = True Then VAT6 = Reader("StawkaVAT") & " "
+                            If CzyJestJM = True Then JM6 = Reader("Jednostka") & " "
+                            If CzyJestIndeks = True Then KU6 = Reader("Indeks") & " "
+                            If CzyJestPrzelicznik = True Then Przelicznik6 = If(IsDBNull(Reader("Przelicznik")), Nothing, Reader("Przelicznik"))
+                            If CzyJestDataZm = True Then DataZm6 = Reader("DataZmiany") & " "
+                            If CzyJestProducent = True Then Producent6 = Reader("Producent") & " "
+                            If CzyJestJMPrzelicz = True Then JM2 = Reader("JednostkaPrzelicz") & " "
                             ' 13 is DlugKod. Longer codes do not fit the code field, so they are
                             ' logged by ZaDlugiKod and not sent, but still counted as processed.
                             If Kod6.Length > 13 Then
@@ -764,7 +764,7 @@ Public Class FormWeWy
                     Pozamykaj()
                     Exit Sub
                 End If
-                Leader.Close()
+                Reader.Close()
 
                 ' The copy is saved even after an interrupted send. DATE-DB is then not sent, so
                 ' the collector keeps its previous date and the file's date line will not match

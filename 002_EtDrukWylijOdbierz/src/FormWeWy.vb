@@ -321,11 +321,11 @@ Public Class FormWeWy
 
             Polaczenie.ConnectionTimeout = 7
 
-            Dim P1 As New Szyfrowanie
+            Dim Szyfrowanie As New Szyfrowanie
             If OdczytParam("Konfiguracja", "Typ połączenia", "nic") = "Connection String" Then
                 ' The "%%pass%" placeholder in the stored string is replaced by the decrypted
                 ' password.
-                Polaczenie.ConnectionString = BazaDanych.Replace("%%pass%", P1.Decrypt(OdczytParam("Konfiguracja", "Hasło", "")))
+                Polaczenie.ConnectionString = BazaDanych.Replace("%%pass%", Szyfrowanie.Decrypt(OdczytParam("Konfiguracja", "Hasło", "")))
             ElseIf OdczytParam("Konfiguracja", "Autoryzacja", "nic") = "Połączenie zaufane" Then
                 Dim Sterownik As String
                 Dim NazwaSerwer As String
@@ -367,7 +367,7 @@ Public Class FormWeWy
             ElseIf OdczytParam("Konfiguracja", "Autoryzacja", "nic") = "z konfiguracji ODBC" Then
                 Polaczenie.ConnectionString = "DSN=" & BazaDanych
             Else
-                Polaczenie.ConnectionString = "DSN=" & BazaDanych & ";Uid=" & OdczytParam("Konfiguracja", "Użytkownik", "") & ";Pwd=" & P1.Decrypt(OdczytParam("Konfiguracja", "Hasło", ""))
+                Polaczenie.ConnectionString = "DSN=" & BazaDanych & ";Uid=" & OdczytParam("Konfiguracja", "Użytkownik", "") & ";Pwd=" & Szyfrowanie.Decrypt(OdczytParam("Konfiguracja", "Hasło", ""))
             End If
 
             Polaczenie.Open()
@@ -1361,7 +1361,7 @@ Public Class FormWeWy
             Else
                 ' Reply lines have the form key:value, separated by CR.
                 Dim Linie() As String = Odpowiedz.Split(CType(vbCr, Char))
-                Dim Zasilanie As String = ""
+                Dim WersjaProgramu As String = ""
                 Dim NumerSeryjny As String = "---"
                 Dim LiczbaTow As Integer = -1
                 Dim LiczbaTran As Integer = -1
@@ -1384,7 +1384,7 @@ Public Class FormWeWy
                         If Odczyt(0) = "S/N" Then
                             NumerSeryjny = Odczyt(1)
                         ElseIf Odczyt(0) = "Program" Then
-                            Zasilanie = Odczyt(1)
+                            WersjaProgramu = Odczyt(1)
                         ElseIf Odczyt(0) = "Records DB" Then
                             LiczbaTow = CInt(Odczyt(1))
                         ElseIf Odczyt(0) = "Transactions" Then
@@ -1403,14 +1403,14 @@ Public Class FormWeWy
                 Next
 
                 ' Without a Program line, Exit Function returns False.
-                If Zasilanie = "" Then
+                If WersjaProgramu = "" Then
                     MessageBox.Show("Nie rozponano wersji oprogramowania w kolektorze", "Błąd", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                     Odp = False
                     Exit Function
                 End If
                 If Not NumerSeryjny = "" Then LblNumerSeryjny.Text = NumerSeryjny
-                LblWersjaProgramu.Text = Zasilanie
-                If Zasilanie.IndexOf("PCM ver.2") = -1 And Zasilanie.IndexOf("EtDruk ver.2") = -1 And Zasilanie.IndexOf("EtDruk ver.3") = -1 Then
+                LblWersjaProgramu.Text = WersjaProgramu
+                If WersjaProgramu.IndexOf("PCM ver.2") = -1 And WersjaProgramu.IndexOf("EtDruk ver.2") = -1 And WersjaProgramu.IndexOf("EtDruk ver.3") = -1 Then
                     MessageBox.Show("Nieobsługiwana wersja oprogramowania w kolektorze", "Błąd", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                     Odp = False
                     Exit Function
@@ -1419,9 +1419,9 @@ Public Class FormWeWy
                     ' JednostkaPrzelicz field in every record line. Wyslij calls StatusKolektora
                     ' before building lines, so these flags match the connected collector. Both
                     ' found indexes are at least the position of "ver.", which is above 2.
-                    NastepnyWyraz = Zasilanie.IndexOf("ver.")
-                    ProducentWbazie = Zasilanie.IndexOf("P", NastepnyWyraz) > 2
-                    JM2Wbazie = Zasilanie.IndexOf("J", NastepnyWyraz) > 2
+                    NastepnyWyraz = WersjaProgramu.IndexOf("ver.")
+                    ProducentWbazie = WersjaProgramu.IndexOf("P", NastepnyWyraz) > 2
+                    JM2Wbazie = WersjaProgramu.IndexOf("J", NastepnyWyraz) > 2
                 End If
                 ' A failed parse leaves DateTime.MinValue, which never matches a copy file's date
                 ' line.

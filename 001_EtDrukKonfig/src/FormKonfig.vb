@@ -258,7 +258,7 @@ Public Class FormKonfig
             Dim SQLBrakOpcjonalne, SQLBrak As String
             Dim OknoWynikSQL As FormWynikSQL
             Dim LiczbaPozycji As Integer
-            Dim ErrJedPrzeliczInd, ErrZmienaInd, ErrProducenInd, ErrStanInd, ErrIndex As Boolean
+            Dim ErrJednostkaInd, ErrJedPrzeliczInd, ErrProducenInd, ErrStanInd, ErrIndex As Boolean
             Dim ErrNazwaInd, ErrKodInd, ErrCenaInd, ErrCenaZakInd, ErrStawkaVat, ErrPrzeliczInd, ErrDataZmiany As Boolean
             Dim tablica As String
             ConnEANSKAN = DajPolaczenie()
@@ -287,9 +287,9 @@ Public Class FormKonfig
                 ErrCenaZakInd = False
                 ErrStanInd = False
                 ErrStawkaVat = False
-                ErrJedPrzeliczInd = False
+                ErrJednostkaInd = False
                 ErrPrzeliczInd = False
-                ErrZmienaInd = False
+                ErrJedPrzeliczInd = False
                 ErrDataZmiany = False
                 ErrProducenInd = False
                 ErrIndex = False
@@ -315,13 +315,13 @@ Public Class FormKonfig
                         ErrStawkaVat = True
                     End If
                     If Reader.GetName(i).ToLower = "jednostka" Then
-                        ErrJedPrzeliczInd = True
+                        ErrJednostkaInd = True
                     End If
                     If Reader.GetName(i).ToLower = "przelicznik" Then
                         ErrPrzeliczInd = True
                     End If
                     If Reader.GetName(i).ToLower = "jednostkaprzelicz" Then
-                        ErrZmienaInd = True
+                        ErrJedPrzeliczInd = True
                     End If
                     If Reader.GetName(i).ToLower = "datazmiany" Then
                         ErrDataZmiany = True
@@ -383,13 +383,13 @@ Public Class FormKonfig
                 If ErrStawkaVat = False Then
                     SQLBrakOpcjonalne = SQLBrakOpcjonalne & ", StawkaVAT"
                 End If
-                If ErrJedPrzeliczInd = False Then
+                If ErrJednostkaInd = False Then
                     SQLBrakOpcjonalne = SQLBrakOpcjonalne & ", Jednostka"
                 End If
                 If ErrPrzeliczInd = False Then
                     SQLBrakOpcjonalne = SQLBrakOpcjonalne & ", Przelicznik"
                 End If
-                If ErrZmienaInd = False Then
+                If ErrJedPrzeliczInd = False Then
                     SQLBrakOpcjonalne = SQLBrakOpcjonalne & ", JednostkaPrzelicz"
                 End If
                 If ErrDataZmiany = False Then

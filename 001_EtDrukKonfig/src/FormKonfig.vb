@@ -449,7 +449,7 @@ Public Class FormKonfig
         Try
             Klucz = Registry.CurrentUser.CreateSubKey("SOFTWARE\\PELRIMEX\\" & NazwaApl & "\\" & Grupa, RegistryKeyPermissionCheck.ReadWriteSubTree)
             If WartoscParam.Contains(vbCrLf) Then
-                Klucz.SetValue(NazwaParam, WartoscParam.Replace(vbCrLf, vbCrLf.Substring(0, 1)).Split(vbCrLf.Substring(0, 1)), RegistryValueKind.MultiString)
+                Klucz.SetValue(NazwaParam, WartoscParam.Replace(vbCrLf, vbCr).Split(vbCr), RegistryValueKind.MultiString)
             Else
                 Klucz.SetValue(NazwaParam, WartoscParam)
             End If

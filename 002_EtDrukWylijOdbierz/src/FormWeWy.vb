@@ -148,7 +148,7 @@ Public Class FormWeWy
             If WejscieDoRejestru Is Nothing Then
                 Return WartoscDomyslna
             Else
-                Zwrot = WejscieDoRejestru.GetValue(NazwaParam, CStr(WartoscDomyslna))
+                Zwrot = WejscieDoRejestru.GetValue(NazwaParam, WartoscDomyslna)
                 If IsArray(Zwrot) Then
                     Return ArrayToStringCrLf(Zwrot)
                 Else
@@ -171,7 +171,7 @@ Public Class FormWeWy
             If WejscieDoRejestru Is Nothing Then
                 Return WartoscDomyslna
             Else
-                Zwrot = WejscieDoRejestru.GetValue(NazwaParam, CStr(WartoscDomyslna))
+                Zwrot = WejscieDoRejestru.GetValue(NazwaParam, WartoscDomyslna)
                 If IsArray(Zwrot) Then
                     Return ArrayToStringCrLf(Zwrot)
                 Else

@@ -589,9 +589,9 @@ Public Class FormWeWy
                             If CzyJestDataZm = True Then DataZm6 = Reader("DataZmiany") & " "
                             If CzyJestProducent = True Then Producent6 = Reader("Producent") & " "
                             If CzyJestJMPrzelicz = True Then JM2 = Reader("JednostkaPrzelicz") & " "
-                            ' 13 is DlugKod. Longer codes do not fit the code field, so they are
-                            ' logged by ZaDlugiKod and not sent, but still counted as processed.
-                            If Kod6.Length > 13 Then
+                            ' Longer codes do not fit the code field, so they are logged by
+                            ' ZaDlugiKod and not sent, but still counted as processed.
+                            If Kod6.Length > DlugKod Then
                                 ZaDlugiKod(Kod6, Nazwa6)
                             Else
                                 ' ADO-DB is used when the collector last reported zero records,
@@ -942,7 +942,7 @@ Public Class FormWeWy
                         ' code is characters 7-19 and the stored body starts at 7, matching what
                         ' Wyslij stores. A duplicate code throws, and the exception is passed to
                         ' the caller.
-                        TabelaKopiiBazy.Rows.Add({Linijka.Substring(7, 13), Linijka.Substring(7)})
+                        TabelaKopiiBazy.Rows.Add({Linijka.Substring(7, DlugKod), Linijka.Substring(7)})
                         Proba4 = 0
                     End If
                     ProgressBar1.Value = PobranoBazaLiczbaTow
@@ -1051,7 +1051,7 @@ Public Class FormWeWy
                 ' File lines hold bodies without the prefix, so the code is the first 13
                 ' characters. A duplicate code throws into the Catch below, and the rows read so
                 ' far remain in the table.
-                TabelaKopiiBazy.Rows.Add({Linijka.Substring(0, 13), Linijka})
+                TabelaKopiiBazy.Rows.Add({Linijka.Substring(0, DlugKod), Linijka})
                 Licznik = Licznik + 1
                 If Licznik Mod 10 = 0 Then
                     LblRodzajTransm.Text = "Odczyt kopii bazy danych kolektora " & Licznik
